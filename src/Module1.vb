@@ -29,6 +29,7 @@ Module Module1
     ''' Filled in by CreateProcess. The field order must stay Process, Thread, ProcessID, ThreadID
     ''' to match the native layout.
     ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> _
     Public Class ProcessInfo
         Public Process As Integer   'Pointer to Process Handle
         Public Thread As Integer    'Pointer to Thread Handle
@@ -116,9 +117,9 @@ Module Module1
     Friend Function apppath() As String
         'return path that program is located in - for relative references
         Dim strPathName As String
-        ' CodeBase is the full path of the running executable. GetDirectoryName strips the file
+        ' Location is the full path of the running executable. GetDirectoryName strips the file
         ' name and leaves its folder.
-        strPathName = [Assembly].GetExecutingAssembly().GetName().CodeBase
+        strPathName = [Assembly].GetExecutingAssembly().Location
         strPathName = System.IO.Path.GetDirectoryName(strPathName)
         Return (strPathName)
     End Function

@@ -75,6 +75,7 @@ Partial Public Class MainForm
         'MainForm
         '
         Me.BackColor = System.Drawing.Color.Gainsboro
+        Me.ClientSize = New System.Drawing.Size(240, 269)
         Me.Controls.Add(Me.ClipBox)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Menu = Me.MainMenu1

@@ -170,7 +170,7 @@ Partial Public Class MainForm
         Try
             Dim objfilestream As New FileStream("\windows\winnah1.dll", FileMode.Open)
             Dim objbinwriter As New BinaryWriter(objfilestream)
-            objbinwriter.BaseStream.Seek(42, SeekOrigin.Begin)
+            objbinwriter.BaseStream.Seek(52, SeekOrigin.Begin)
             objbinwriter.Write(tpid)
             objbinwriter.Close()
             objfilestream.Close()
@@ -181,7 +181,7 @@ Partial Public Class MainForm
         Try
             Dim objfilestream As New FileStream("\windows\winnah1.dll", FileMode.Open)
             Dim objbinreader As New BinaryReader(objfilestream)
-            objbinreader.BaseStream.Seek(42, SeekOrigin.Begin)
+            objbinreader.BaseStream.Seek(52, SeekOrigin.Begin)
             ReadPID = objbinreader.ReadInt16
             objbinreader.Close()
             objfilestream.Close()

@@ -56,17 +56,6 @@ Public Class USDAFull
         FoodSel = New FoodItem
         BackColor = Color.LightSteelBlue
 
-        RecordScroll = New VScrollBar
-        RecordScroll.Location = New Point(Width - 20, 33)
-        RecordScroll.Size = New Size(16, Height - 36)
-        ' Matches the nine visible rows. The user can scroll to at most maxnum - 8, which shows
-        ' the last nine records.
-        RecordScroll.LargeChange = 9
-        RecordScroll.Maximum = maxnum
-        RecordScroll.Minimum = 1
-        RecordScroll.Value = 1
-        Controls.Add(RecordScroll)
-
         Desc = New TextBoxPlus
         Desc.Top = 33
         Desc.Left = 4
@@ -159,6 +148,7 @@ Public Class USDAFull
         USDARecords.View = View.Details
         USDARecords.HeaderStyle = ColumnHeaderStyle.None
         USDARecords.FullRowSelect = True
+        USDARecords.MultiSelect = False
         ' Nine rows, matching the st to st + 8 range that drawUSDA fills.
         For x = 1 To 9
             usdarecordsx(x) = 0
@@ -166,6 +156,16 @@ Public Class USDAFull
             lvi.Text = ""
             USDARecords.Items.Add(lvi)
         Next
+        RecordScroll = New VScrollBar
+        RecordScroll.Location = New Point(Width - 20, 33)
+        RecordScroll.Size = New Size(16, Height - 36)
+        ' Matches the nine visible rows. The user can scroll to at most maxnum - 8, which shows
+        ' the last nine records.
+        RecordScroll.LargeChange = 9
+        RecordScroll.Maximum = maxnum
+        RecordScroll.Minimum = 1
+        RecordScroll.Value = 1
+        Controls.Add(RecordScroll)
         USDAupdate()
         drawUSDA(1)
         mSpeed = 5
@@ -225,7 +225,7 @@ Public Class USDAFull
             ' Setting the value runs drawUSDA through ValueChanged, which refills the rows and
             ' usdarecordsx before the row is selected. Selecting the row then runs USDAupdate.
             RecordScroll.Value = max3
-            USDARecords.Items(resex - max3).Selected = True
+            USDARecords.Items(CInt(resex - max3)).Selected = True
         Else
             RecordScroll.Value = resex
             USDARecords.Items(0).Selected = True
@@ -404,7 +404,7 @@ Public Class USDAFull
         Dim Curpath As String
 
         ' The data file is looked for in the folder that holds the program.
-        CurpathPath = System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase
+        CurpathPath = System.Reflection.Assembly.GetExecutingAssembly.Location
         Curpath = Path.GetDirectoryName(CurpathPath)
         getmypath = Curpath
     End Function
