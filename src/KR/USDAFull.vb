@@ -216,10 +216,10 @@ Public Class USDAFull
         If FileOpen = 0 Then Exit Sub
         Dim resex As Long
         Dim max3 As Integer
-        ' The list shows nine rows. For matches near the end, the scroll stops at maxnum - 6 and
+        ' The list shows nine rows. For matches near the end, the scroll stops at maxnum - 8 and
         ' the matching row is picked within the page. Example: maxnum 10713 and match 10711 give
-        ' scroll value 10707 and row 4.
-        max3 = maxnum - 6
+        ' scroll value 10705 and row 6.
+        max3 = maxnum - 8
         resex = USDAlookup(tx)
         If resex > max3 Then
             ' Setting the value runs drawUSDA through ValueChanged, which refills the rows and
