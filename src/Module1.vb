@@ -38,6 +38,7 @@ Module Module1
     End Class
 
     Private Declare Function CreateProcess Lib "coredll.Dll" (ByVal strImageName As String, ByVal strCmdLine As String, ByVal pProcessAttributes As IntPtr, ByVal pThreadAttributes As IntPtr, ByVal bInheritsHandle As Integer, ByVal dwCreationFlags As Integer, ByVal pEnvironment As IntPtr, ByVal pCurrentDir As IntPtr, ByVal bArray() As Byte, ByVal oProc As ProcessInfo) As Integer
+    Private Declare Function CloseHandle Lib "coredll.Dll" (ByVal hObject As Integer) As Integer
 
     Friend Sub showinp()
         'show input panel
@@ -82,7 +83,7 @@ Module Module1
 
     ''' <summary>
     ''' tpath goes to iexplore.exe as its command line. The result of CreateProcess is ignored and
-    ''' the call returns without waiting.
+    ''' the call returns without waiting; the process and thread handles it hands back are closed.
     ''' </summary>
     Friend Sub runie(ByVal tpath As String)
         'run a program without waiting
@@ -95,6 +96,8 @@ Module Module1
                 , IntPtr.Zero, IntPtr.Zero, _
                 0, 0, IntPtr.Zero, IntPtr.Zero, _
                 New Byte(128) {}, oProc)
+        CloseHandle(oProc.Process)
+        CloseHandle(oProc.Thread)
     End Sub
 
     ''' <summary>
@@ -112,6 +115,8 @@ Module Module1
                 , IntPtr.Zero, IntPtr.Zero, _
                 0, 0, IntPtr.Zero, IntPtr.Zero, _
                 New Byte(128) {}, oProc)
+        CloseHandle(oProc.Process)
+        CloseHandle(oProc.Thread)
     End Sub
 
     Friend Function apppath() As String

@@ -1,4 +1,4 @@
-/* Stand-in for coredll.dll, the device's system library: the two calls the program makes. */
+/* Stand-in for coredll.dll, the device's system library: the calls the program makes. */
 #include <spawn.h>
 #include <sys/wait.h>
 #include <unistd.h>
@@ -22,3 +22,6 @@ int CreateProcess(const char *image, const char *cmdline, void *pa, void *ta, in
     }
     return child > 0 && waitpid(child, &status, 0) == child && WIFEXITED(status) && WEXITSTATUS(status) == 0;
 }
+
+/* CreateProcess here hands back no handles in procinfo, so there is none to close: 0 fails. */
+int CloseHandle(int handle) { return handle != 0; }

@@ -27,11 +27,8 @@ Public MustInherit Class Harness
         Return Answer(AddressOf main.Show)
     End Function
 
-    ''' <summary>Ends a main window and lets go of its food file, which it holds open.</summary>
+    ''' <summary>Ends a main window, whose food panel lets go of the food file.</summary>
     Protected Sub Shut(ByVal main As MainForm)
-        If main.USDAFl IsNot Nothing Then
-            CType(GetType(USDAFull).GetField("fsUSDA", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main.USDAFl), FileStream)?.Close()
-        End If
         main.Dispose()
     End Sub
 

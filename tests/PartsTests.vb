@@ -34,7 +34,15 @@ Public Class PartsTests
         Assert.False(box.Press("."c))
         box.Text = "2.5"
         Assert.True(box.Press("."c))
-        Assert.Equal("3.5", box.Key(Keys.Up))
+        ' Where the culture writes decimals with a comma, steps still write the '.' that Val reads.
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("3.5", box.Key(Keys.Up))
+            Assert.Equal("2.5", box.Key(Keys.Down))
+        Finally
+            Globalization.CultureInfo.CurrentCulture = culture
+        End Try
         box.Text = "0.4"
         Assert.Equal("0", box.Key(Keys.Down))
     End Sub

@@ -57,10 +57,10 @@ Partial Public Class MainForm
         End If
         GC.Collect()
         System.Windows.Forms.Cursor.Current = Cursors.Default
-        ' ClipBox has to hold focus before GetFocus, because m_msg keeps that window handle for
-        ' every later copy.
+        ' m_msg keeps ClipBox's own window handle for every later copy. The box is hidden and
+        ' cannot take focus, so GetFocus would give some other window.
         ClipBox.Focus()
-        Dim hwnd As IntPtr = GetFocus()
+        Dim hwnd As IntPtr = ClipBox.Handle
         m_msg = Message.Create(hwnd, 0, IntPtr.Zero, IntPtr.Zero)
     End Sub
     Private Sub MainForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed

@@ -40,8 +40,9 @@ Public Class TextBoxPlus
                 If e.KeyCode = Keys.Up Then
                     Try
                         ' Up adds 1 to the numeric value: "2.5" becomes "3.5", and non-numeric
-                        ' text counts as 0, giving "1".
-                        Me.Text = Format(Val(Me.Text) + 1, "")
+                        ' text counts as 0, giving "1". The result is written with a '.', which
+                        ' Val reads in any culture.
+                        Me.Text = (Val(Me.Text) + 1).ToString(System.Globalization.CultureInfo.InvariantCulture)
                         Me.SelectionStart = Me.Text.Length
                         e.Handled = True
                         Exit Sub
@@ -55,7 +56,7 @@ Public Class TextBoxPlus
                     End Try
                     ' Down never goes below 0, so "0.4" becomes "0".
                     If newVal < 0 Then newVal = 0
-                    Me.Text = Format(newVal, "")
+                    Me.Text = newVal.ToString(System.Globalization.CultureInfo.InvariantCulture)
                     Me.SelectionStart = Me.Text.Length
                     e.Handled = True
                     Exit Sub

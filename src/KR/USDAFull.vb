@@ -37,10 +37,11 @@ Public Class USDAFull
         FileOpen = 0
         Try
             fsUSDA = New FileStream(getmypath() & "\nmsup.dll", FileMode.Open)
-            brUSDA = New BinaryReader(fsUSDA)
+            ' Text is one byte a character (Latin-1), so a padded field has the same length in bytes.
+            brUSDA = New BinaryReader(fsUSDA, System.Text.Encoding.GetEncoding(28591))
             ' Reader and writer share one stream and one position, so every read or write seeks
             ' first; a write moves the spot the next read starts from.
-            bwUSDA = New BinaryWriter(fsUSDA)
+            bwUSDA = New BinaryWriter(fsUSDA, System.Text.Encoding.GetEncoding(28591))
             FileOpen = 1
 
 
@@ -440,11 +441,10 @@ Public Class USDAFull
         ' Appends after the last record, so the new record number is the old count + 1.
         bwUSDA.BaseStream.Seek(0, SeekOrigin.End)
         ' Each string is written with a one-byte length prefix, so a 60-character description
-        ' takes 61 bytes, the portion 41, and twelve Int16 values 24: 61 + 41 + 24 = 126. This
-        ' holds only while the text is single-byte and no longer than the padding, which does not
-        ' cut longer text.
-        bwUSDA.Write(tdesc.PadRight(60, Chr(32)))
-        bwUSDA.Write(tport.PadRight(40, Chr(32)))
+        ' takes 61 bytes, the portion 41, and twelve Int16 values 24: 61 + 41 + 24 = 126. Longer
+        ' text is cut to the padded width.
+        bwUSDA.Write(tdesc.PadRight(60, Chr(32)).Substring(0, 60))
+        bwUSDA.Write(tport.PadRight(40, Chr(32)).Substring(0, 40))
         bwUSDA.Write(tcal)
         bwUSDA.Write(tpro)
         bwUSDA.Write(tfat)
@@ -465,8 +465,8 @@ Public Class USDAFull
         If trec < 1 Or FileOpen = 0 Then Exit Sub
 
         bwUSDA.BaseStream.Seek(126 * trec - 126, 0)
-        bwUSDA.Write(tdesc.PadRight(60, Chr(32)))
-        bwUSDA.Write(tport.PadRight(40, Chr(32)))
+        bwUSDA.Write(tdesc.PadRight(60, Chr(32)).Substring(0, 60))
+        bwUSDA.Write(tport.PadRight(40, Chr(32)).Substring(0, 40))
         bwUSDA.Write(tcal)
         bwUSDA.Write(tpro)
         bwUSDA.Write(tfat)
@@ -490,7 +490,7 @@ Public Class USDAFull
         ' Rewrites only the 61-byte description field. The portion and the values stay as they
         ' are.
         bwUSDA.BaseStream.Seek(126 * trec - 126, 0)
-        bwUSDA.Write(tdesc.PadRight(60, Chr(32)))
+        bwUSDA.Write(tdesc.PadRight(60, Chr(32)).Substring(0, 60))
         bwUSDA.Flush()
 
 
@@ -535,6 +535,11 @@ Public Class USDAFull
         bwUSDA.Write(tpid)
 
     End Function
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The food file stays open while the panel lives, so it is flushed and let go with it.
+        If disposing And FileOpen = 1 Then bwUSDA.Close()
+        MyBase.Dispose(disposing)
+    End Sub
 
 End Class
 End Namespace
