@@ -60,12 +60,11 @@ Partial Public Class MainForm
         ' m_msg keeps ClipBox's own window handle for every later copy. The box is hidden and
         ' cannot take focus, so GetFocus would give some other window.
         ClipBox.Focus()
-        Dim hwnd As IntPtr = ClipBox.Handle
-        m_msg = Message.Create(hwnd, 0, IntPtr.Zero, IntPtr.Zero)
+        m_msg = Message.Create(ClipBox.Handle, 0, IntPtr.Zero, IntPtr.Zero)
     End Sub
     Private Sub MainForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
     End Sub
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIUnload.Click
+    Private Sub MIUnload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MIUnload.Click
         Application.Exit()
     End Sub
     Private Sub MenuItem15_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
