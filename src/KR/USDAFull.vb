@@ -26,7 +26,7 @@ Public Class USDAFull
     Dim maxnum As Integer
     Dim FoodSel As FoodItem
     Public Sub New()
-        MyBase.new()
+        MyBase.New()
 
         Me.Location = New Point(0, 0)
         Me.Size = New Size(240, 269) ' 320*400
@@ -215,20 +215,20 @@ Public Class USDAFull
     Private Sub lookupcheck(ByVal tx As String)
         If tx = "" Then Exit Sub
         If FileOpen = 0 Then Exit Sub
-        Dim resex As Long
-        Dim max3 As Integer
+        Dim matchrec As Long
+        Dim maxscroll As Integer
         ' The list shows nine rows. For matches near the end, the scroll stops at maxnum - 8 and
         ' the matching row is picked within the page. Example: maxnum 10713 and match 10711 give
         ' scroll value 10705 and row 6.
-        max3 = maxnum - 8
-        resex = USDAlookup(tx)
-        If resex > max3 Then
+        maxscroll = maxnum - 8
+        matchrec = USDAlookup(tx)
+        If matchrec > maxscroll Then
             ' Setting the value runs drawUSDA through ValueChanged, which refills the rows and
             ' usdarecordsx before the row is selected. Selecting the row then runs USDAupdate.
-            RecordScroll.Value = max3
-            USDARecords.Items(CInt(resex - max3)).Selected = True
+            RecordScroll.Value = maxscroll
+            USDARecords.Items(CInt(matchrec - maxscroll)).Selected = True
         Else
-            RecordScroll.Value = resex
+            RecordScroll.Value = matchrec
             USDARecords.Items(0).Selected = True
         End If
     End Sub
@@ -236,7 +236,7 @@ Public Class USDAFull
         Dim cnt As Long
         Dim testrec As Long
         Dim df As String
-        Dim bot, top, lastr2, lastr1, lastr0, ftest As Long
+        Dim bot, top, lastbot, lasttop, lasttest, ftest As Long
 
         ftest = 0
         If FileOpen = 0 Then Exit Function
@@ -248,9 +248,9 @@ Public Class USDAFull
             testrec = usdarecordsx(USDARecords.SelectedIndices(0))
         End If
 
-        lastr0 = 0
-        lastr1 = 0
-        lastr2 = 0
+        lasttest = 0
+        lasttop = 0
+        lastbot = 0
         Do
             getUSDArecord(testrec)
             df = brUSDA.ReadString
@@ -264,14 +264,14 @@ Public Class USDAFull
             Else
                 ' If top, bottom and probe have not changed since the last pass, the search is
                 ' stuck. The nearest record is returned and the text turns red.
-                If lastr1 = top And lastr2 = bot And lastr0 = testrec Then
+                If lasttop = top And lastbot = bot And lasttest = testrec Then
                     ftest = testrec
                     LookUp.ForeColor = Color.FromArgb(255, 0, 0)
                     Exit Do
                 End If
-                lastr1 = top
-                lastr2 = bot
-                lastr0 = testrec
+                lasttop = top
+                lastbot = bot
+                lasttest = testrec
 
                 If (targstr.ToUpper > Mid(df, 1, Len(targstr)).ToUpper) Then
                     bot = testrec
@@ -378,7 +378,7 @@ Public Class USDAFull
         Dim c As Integer
         Dim i As Long
         Dim df As String
-        Dim foo As Exception
+        Dim ex As Exception
         c = 0
         ' Fills the nine list rows with records st to st + 8. Rows past maxnum are blanked. A row
         ' whose read fails keeps its previous text.
@@ -387,7 +387,7 @@ Public Class USDAFull
                 brUSDA.BaseStream.Seek(126 * i - 126, 0)
                 Try
                     USDARecords.Items(c).Text = (brUSDA.ReadString.TrimEnd) & "  /  " & brUSDA.ReadString.TrimEnd
-                Catch foo
+                Catch ex
                 End Try
             Else
                 USDARecords.Items(c).Text = ""
