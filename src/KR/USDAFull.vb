@@ -384,7 +384,7 @@ Public Class USDAFull
         ' whose read fails keeps its previous text.
         For i = st To st + 8
             If i <= maxnum And FileOpen = 1 Then
-                brUSDA.BaseStream.Seek(126 * i - 126, 0)
+                brUSDA.BaseStream.Seek(126 * i - 126, SeekOrigin.Begin)
                 Try
                     USDARecords.Items(c).Text = (brUSDA.ReadString.TrimEnd) & "  /  " & brUSDA.ReadString.TrimEnd
                 Catch ex
@@ -401,18 +401,13 @@ Public Class USDAFull
         USDAupdate()
     End Sub
     Private Function getmypath() As String
-        Dim CurpathPath As String
-        Dim Curpath As String
-
         ' The data file is looked for in the folder that holds the program.
-        CurpathPath = System.Reflection.Assembly.GetExecutingAssembly.Location
-        Curpath = Path.GetDirectoryName(CurpathPath)
-        getmypath = Curpath
+        getmypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
     End Function
     Private Sub getUSDArecord(ByVal trec As Long)
         If trec < 1 Or FileOpen = 0 Then Exit Sub
         ' Records are 1-based and 126 bytes long: record 1 starts at offset 0, record 3 at 252.
-        brUSDA.BaseStream.Seek(126 * trec - 126, 0)
+        brUSDA.BaseStream.Seek(126 * trec - 126, SeekOrigin.Begin)
     End Sub
     Function countRecords() As Integer
         If FileOpen = 0 Then
@@ -421,11 +416,9 @@ Public Class USDAFull
             countRecords = 10713
             Exit Function
         End If
-        Dim foo1 As Long
         brUSDA.BaseStream.Seek(0, SeekOrigin.End)
         ' Assumes the file is a whole number of 126-byte records.
-        foo1 = brUSDA.BaseStream.Position / 126
-        countRecords = foo1
+        countRecords = brUSDA.BaseStream.Position / 126
     End Function
 
     Private Sub ClipCopyMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClipCopyMenu.Click
@@ -464,7 +457,7 @@ Public Class USDAFull
 
         If trec < 1 Or FileOpen = 0 Then Exit Sub
 
-        bwUSDA.BaseStream.Seek(126 * trec - 126, 0)
+        bwUSDA.BaseStream.Seek(126 * trec - 126, SeekOrigin.Begin)
         bwUSDA.Write(tdesc.PadRight(60, Chr(32)).Substring(0, 60))
         bwUSDA.Write(tport.PadRight(40, Chr(32)).Substring(0, 40))
         bwUSDA.Write(tcal)
@@ -489,7 +482,7 @@ Public Class USDAFull
 
         ' Rewrites only the 61-byte description field. The portion and the values stay as they
         ' are.
-        bwUSDA.BaseStream.Seek(126 * trec - 126, 0)
+        bwUSDA.BaseStream.Seek(126 * trec - 126, SeekOrigin.Begin)
         bwUSDA.Write(tdesc.PadRight(60, Chr(32)).Substring(0, 60))
         bwUSDA.Flush()
 
@@ -497,21 +490,21 @@ Public Class USDAFull
     End Sub
     Public Sub ReadRecord(ByVal trec As Integer, ByRef tdesc As String, ByRef tport As String, ByRef tstat As Int16)
         If trec < 1 Or FileOpen = 0 Then Exit Sub
-        brUSDA.BaseStream.Seek(126 * trec - 126, 0)
+        brUSDA.BaseStream.Seek(126 * trec - 126, SeekOrigin.Begin)
         tdesc = brUSDA.ReadString.TrimEnd
         tport = brUSDA.ReadString.TrimEnd
         ' The first Int16 after the two strings is the calorie field.
         tstat = brUSDA.ReadInt16
     End Sub
     Public Function ReadPID()
-        Dim tcal, tmono, tpoly, tfat, tcho, tsat, tpro, tcho2, tref, tSod, tcrb, tsug, tfib As Int16
+        Dim tcal As Int16
         Dim tslot As Integer
         Dim df, dp As String
         If FileOpen = 0 Then Exit Function
         ' The value is kept in the calorie field of the second-to-last record. With 10713 records,
         ' that is record 10712 at offset 1349586.
         tslot = countRecords() - 1
-        brUSDA.BaseStream.Seek(126 * tslot - 126, 0)
+        brUSDA.BaseStream.Seek(126 * tslot - 126, SeekOrigin.Begin)
         df = brUSDA.ReadString.TrimEnd
         dp = brUSDA.ReadString.TrimEnd
         tcal = brUSDA.ReadInt16
@@ -528,7 +521,7 @@ Public Class USDAFull
         tport = ""
         ' Blank text of the same padded width puts tpid at byte 102 of the slot (61 + 41), where
         ' ReadPID reads it.
-        bwUSDA.BaseStream.Seek(126 * tslot - 126, 0)
+        bwUSDA.BaseStream.Seek(126 * tslot - 126, SeekOrigin.Begin)
         bwUSDA.Write(tdesc.PadRight(60, Chr(32)))
         bwUSDA.Write(tport.PadRight(40, Chr(32)))
 
