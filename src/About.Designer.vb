@@ -93,7 +93,7 @@ Partial Public Class About
         Me.Button2.Size = New System.Drawing.Size(64, 24)
         Me.Button2.Text = "Finish"
         Me.ClientSize = New System.Drawing.Size(240, 269)
-        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(99, Byte), Integer), CType(CType(251, Byte), Integer), CType(CType(99, Byte), Integer))
+        Me.BackColor = System.Drawing.Color.FromArgb(99, 251, 99)
         Me.Controls.Add(Me.Button2)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Panel2)

@@ -183,9 +183,8 @@ Module Module1
         ''' is not checked.
         ''' </summary>
         Public Shared Sub Play(ByVal FileName As String)
-            Dim success As Integer
             'must be a wav file
-            success = Sound.PlaySoundW(FileName, 0, 0)
+            Sound.PlaySoundW(FileName, 0, 0)
         End Sub
 
     End Class
